@@ -1,0 +1,3 @@
+Public Class fmAPS
+
+End Class
