@@ -99,7 +99,7 @@ Partial Friend Class MyApplication
             tmpFileDateAP7 = System.IO.File.GetLastWriteTime(tmpAP7).ToString
             tmpFileDateWork = System.IO.File.GetLastWriteTime(tmpAPClient).ToString
             If System.IO.File.GetLastWriteTime(tmpAP7) > System.IO.File.GetLastWriteTime(tmpAPClient) Then
-                tmpNewClient = tmpAPClient & "." & Format(Date.Now, "yyyyMMddhhmmss")
+                tmpNewClient = tmpAPClient & "." & Format(Date.Now, "yyyyMMddHHmmss")
                 If FileExists(tmpNewClient) Then Kill(tmpNewClient)
                 Rename(tmpAPClient, tmpNewClient)
                 newDate = "Rename OK"
