@@ -188,6 +188,11 @@ L1:
         Me.TopMost = True
     End Sub
 
+    Private Sub frmMsg_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        ' Mono's ShowDialog disables every open form, this one too once ShowGO has shown it.
+        If Me.Modal Then Me.Enabled = True
+    End Sub
+
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 
     End Sub

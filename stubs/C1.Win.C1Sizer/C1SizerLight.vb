@@ -1,6 +1,7 @@
 ' Stand-in for ComponentOne's C1SizerLight, which no registry here serves. It holds only what the
 ' form designers call: a form set to auto-resize scales its controls' bounds and fonts with its
-' client size, from the layout it had at EndInit.
+' client size, from the layout it had when it loaded. Mono scales a form to its fonts after EndInit,
+' so that is the first layout that holds.
 Namespace C1.Win.C1Sizer
     Public Class C1SizerLight
         Inherits System.ComponentModel.Component
@@ -22,12 +23,16 @@ Namespace C1.Win.C1Sizer
         Public Sub BeginInit() Implements System.ComponentModel.ISupportInitialize.BeginInit
         End Sub
 
-        ' Records the form's layout and follows its size from then on.
         Public Sub EndInit() Implements System.ComponentModel.ISupportInitialize.EndInit
             If mForm Is Nothing Then Exit Sub
+            AddHandler mForm.Load, AddressOf Form_Load
+            AddHandler mForm.ClientSizeChanged, AddressOf Form_ClientSizeChanged
+        End Sub
+
+        ' Records the form's layout, which its size is followed from.
+        Private Sub Form_Load(ByVal sender As Object, ByVal e As EventArgs)
             mBaseSize = mForm.ClientSize
             SaveBounds(mForm)
-            AddHandler mForm.ClientSizeChanged, AddressOf Form_ClientSizeChanged
         End Sub
 
         Private Sub SaveBounds(ByVal pParent As Control)
@@ -38,7 +43,7 @@ Namespace C1.Win.C1Sizer
         End Sub
 
         Private Sub Form_ClientSizeChanged(ByVal sender As Object, ByVal e As EventArgs)
-            If mForm.ClientSize.Width = 0 Or mForm.ClientSize.Height = 0 Then Exit Sub
+            If mBaseSize.IsEmpty Or mForm.ClientSize.Width = 0 Or mForm.ClientSize.Height = 0 Then Exit Sub
             Dim sX As Single = CSng(mForm.ClientSize.Width / mBaseSize.Width)
             Dim sY As Single = CSng(mForm.ClientSize.Height / mBaseSize.Height)
             Dim sFont As Single = Math.Min(sX, sY) / msRatio

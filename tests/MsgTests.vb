@@ -1,0 +1,220 @@
+''' <summary>
+''' The message dialogs' jobs. A modal dialog is answered from a timer that runs in its own loop
+''' once the form shows.
+''' </summary>
+Public Class MsgTests
+    ' Runs pAction once pForm is shown.
+    Private Sub WhenShown(ByVal pForm As Form, ByVal pAction As Action)
+        Dim tWait As New Timer With {.Interval = 100}
+        AddHandler tWait.Tick, Sub()
+                                   If Not pForm.Visible Then Exit Sub
+                                   tWait.Stop()
+                                   pAction()
+                               End Sub
+        tWait.Start()
+    End Sub
+
+    ' Lets the form's timer run until it hides the form; returns whether the form was still shown
+    ' after each tick.
+    Private Function ShownAfterTicks(ByVal pForm As Form, ByVal pTimer As Timer) As List(Of Boolean)
+        Dim lShown As New List(Of Boolean)
+        Dim dEnd As Date = Now.AddSeconds(10)
+        AddHandler pTimer.Tick, Sub() lShown.Add(pForm.Visible)
+        Do While pForm.Visible And Now < dEnd
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return lShown
+    End Function
+
+    Private Sub ClickText(ByVal pText As TextBox)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pText, {EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub SureIsTrueOnlyForOK()
+        Using fMsg As New frmMsg
+            Dim sTexts As String = ""
+            WhenShown(fMsg, Sub()
+                                sTexts = fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text & "|" & fMsg.txtMsg.Text
+                                fMsg.cmdOK.PerformClick()
+                            End Sub)
+            Assert.True(fMsg.Sure("msg1"))
+            Assert.Equal("訊息視窗|確定|取消|msg1", sTexts)
+
+            WhenShown(fMsg, Sub()
+                                sTexts = fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text
+                                fMsg.cmdExit.PerformClick()
+                            End Sub)
+            Assert.False(fMsg.Sure("msg2", "T", "Yes", "No"))
+            Assert.Equal("T|Yes|No", sTexts)
+
+            WhenShown(fMsg, Sub() fMsg.Close())
+            Assert.False(fMsg.Sure("msg3"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowMsgReturnsByItsButtons()
+        Using fMsg As New frmMsg
+            Dim bOKShown As Boolean
+            ' pbReturn: OK shows; OK gives True, exit False.
+            WhenShown(fMsg, Sub()
+                                bOKShown = fMsg.cmdOK.Visible
+                                fMsg.cmdOK.PerformClick()
+                            End Sub)
+            Assert.True(fMsg.ShowMsg("m", "T", True))
+            Assert.True(bOKShown)
+            WhenShown(fMsg, Sub() fMsg.cmdExit.PerformClick())
+            Assert.False(fMsg.ShowMsg("m", "T", True))
+            ' Without pbReturn there is no OK, and any dismissal is True.
+            WhenShown(fMsg, Sub()
+                                bOKShown = fMsg.cmdOK.Visible
+                                fMsg.cmdExit.PerformClick()
+                            End Sub)
+            Assert.True(fMsg.ShowMsg("m", "T", False))
+            Assert.False(bOKShown)
+
+            ' psReturn: "y" in any case shows OK and cancel is False; any other value hides OK.
+            WhenShown(fMsg, Sub()
+                                bOKShown = fMsg.cmdOK.Visible
+                                fMsg.cmdExit.PerformClick()
+                            End Sub)
+            Assert.False(fMsg.ShowMsg("m", "T", "y"))
+            Assert.True(bOKShown)
+            WhenShown(fMsg, Sub() fMsg.cmdOK.PerformClick())
+            Assert.True(fMsg.ShowMsg("m", "T", "Y"))
+            WhenShown(fMsg, Sub()
+                                bOKShown = fMsg.cmdOK.Visible
+                                fMsg.cmdExit.PerformClick()
+                            End Sub)
+            Assert.True(fMsg.ShowMsg("m", "T", "N"))
+            Assert.False(bOKShown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShowGOHidesByItsTimerAndShowMsgStopsIt()
+        Using fMsg As New frmMsg
+            fMsg.ShowGO("go", "", 1)
+            Assert.True(fMsg.Visible)
+            Assert.False(fMsg.cmdOK.Visible)
+            Assert.Equal("訊息視窗", fMsg.Text)
+            ' Hidden one tick after the wait.
+            Assert.Equal({True, False}, ShownAfterTicks(fMsg, fMsg.Timer1))
+
+            ' ShowMsg hides a form left open by ShowGO and its countdown no longer closes it.
+            fMsg.ShowGO("go", "", 0)
+            Dim dShown As Date
+            WhenShown(fMsg, Sub() dShown = Now)
+            Dim tAnswer As New Timer With {.Interval = 2500}
+            AddHandler tAnswer.Tick, Sub()
+                                         tAnswer.Stop()
+                                         fMsg.cmdOK.PerformClick()
+                                     End Sub
+            tAnswer.Start()
+            Assert.True(fMsg.ShowMsg("m", "T", True))
+            Assert.True(Now > dShown.AddSeconds(1.5))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TimedMessagesCloseByTheTimer()
+        Using fMsg As New frmMsg
+            Dim bExitShown As Boolean = True
+            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            Assert.True(fMsg.ShowMsg("wait", 0, True))
+            Assert.False(bExitShown)
+            ' mustWait holds for that call only.
+            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            Assert.True(fMsg.ShowMsg("wait", 0))
+            Assert.True(bExitShown)
+
+            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            fMsg.ShowMsgLF("large", 0, True)
+            Assert.False(bExitShown)
+            Assert.Equal(28.0!, fMsg.txtMsg.Font.Size)
+            Assert.True(fMsg.txtMsg.Font.Bold)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TextClickClosesOnlyAFormWithoutOK()
+        Using fMsg As New frmMsg
+            fMsg.ShowGO("go", "", 5)
+            ClickText(fMsg.txtMsg)
+            Assert.False(fMsg.Visible)
+
+            Dim bStillShown As Boolean
+            WhenShown(fMsg, Sub()
+                                ClickText(fMsg.txtMsg)
+                                bStillShown = fMsg.Visible
+                                fMsg.cmdOK.PerformClick()
+                            End Sub)
+            Assert.True(fMsg.Sure("sure?"))
+            Assert.True(bStillShown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FormOpensCentred()
+        Using fMsg As New frmMsg
+            Dim rArea As Drawing.Rectangle = Screen.PrimaryScreen.WorkingArea
+            Dim rForm As Drawing.Rectangle
+            fMsg.ShowGO("go", "", 5)
+            rForm = fMsg.Bounds
+            fMsg.Hide()
+            Assert.InRange(rForm.Left + rForm.Width \ 2, rArea.Left + rArea.Width \ 2 - 2, rArea.Left + rArea.Width \ 2 + 2)
+            Assert.InRange(rForm.Top + rForm.Height \ 2, rArea.Top + rArea.Height \ 2 - 2, rArea.Top + rArea.Height \ 2 + 2)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SplashHidesByItsTimerOrShowHide()
+        Using fNB As New frmMsgNB
+            fNB.ShowSplash("splash", 1)
+            Assert.True(fNB.Visible)
+            Assert.False(fNB.cmdExit.Visible)
+            Assert.False(fNB.cmdOK.Visible)
+            Assert.True(fNB.TopMost)
+            Assert.Equal(Cursors.WaitCursor, fNB.Cursor)
+            ' Hidden on the wait's own tick.
+            Assert.Equal({False}, ShownAfterTicks(fNB, fNB.Timer1))
+            Assert.Equal(Cursors.Default, fNB.Cursor)
+
+            fNB.ShowSplash("splash", 5)
+            fNB.ShowHide()
+            Assert.False(fNB.Visible)
+            Assert.Equal(Cursors.Default, fNB.Cursor)
+
+            ' ShowGO after a splash shows the exit button again; exit hides it and stops the countdown.
+            fNB.ShowGO("go", "T", 1)
+            Assert.True(fNB.Visible)
+            Assert.True(fNB.cmdExit.Visible)
+            Assert.Equal("T", fNB.Text)
+            fNB.cmdExit.PerformClick()
+            Assert.False(fNB.Visible)
+            Assert.False(fNB.Timer1.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ResizingScalesTheLayout()
+        Using fNB As New frmMsgNB
+            fNB.ShowGO("go", "", 5)
+            Dim szBefore As Drawing.Size = fNB.ClientSize
+            Dim rText As Drawing.Rectangle = fNB.txtMsg.Bounds
+            Dim rExit As Drawing.Rectangle = fNB.cmdExit.Bounds
+            Dim iBottom As Integer = fNB.pnlBottom.Height
+            Dim sFont As Single = fNB.txtMsg.Font.Size
+            fNB.ClientSize = New Drawing.Size(szBefore.Width * 3 \ 2, szBefore.Height * 3 \ 2)
+            Application.DoEvents()
+            Assert.InRange(fNB.txtMsg.Width, rText.Width * 3 \ 2 - 2, rText.Width * 3 \ 2 + 2)
+            Assert.InRange(fNB.txtMsg.Top, rText.Top * 3 \ 2 - 2, rText.Top * 3 \ 2 + 2)
+            Assert.InRange(fNB.cmdExit.Left, rExit.Left * 3 \ 2 - 2, rExit.Left * 3 \ 2 + 2)
+            Assert.InRange(fNB.pnlBottom.Height, iBottom * 3 \ 2 - 2, iBottom * 3 \ 2 + 2)
+            Assert.InRange(fNB.txtMsg.Font.Size, sFont * 1.45!, sFont * 1.55!)
+            fNB.ShowHide()
+        End Using
+    End Sub
+End Class
