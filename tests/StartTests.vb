@@ -36,6 +36,7 @@ Public Class StartTests
                     Threading.Thread.Sleep(200)
                 Loop
                 pRun.Kill()
+                pRun.WaitForExit()
             Else
                 Assert.True(pRun.WaitForExit(60000))
             End If
