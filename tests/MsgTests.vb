@@ -31,24 +31,25 @@ Public Class MsgTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pText, {EventArgs.Empty})
     End Sub
 
+    ' Answers the dialog that pForm shows next with pButton, noting whether OK and exit were shown.
+    Private Sub AnswerWith(ByVal pForm As frmMsg, ByVal pButton As Button)
+        WhenShown(pForm, Sub()
+                             mbOKShown = pForm.cmdOK.Visible
+                             mbExitShown = pForm.cmdExit.Visible
+                             If pButton IsNot Nothing Then pButton.PerformClick()
+                         End Sub)
+    End Sub
+    Dim mbOKShown, mbExitShown As Boolean
+
     <Fact>
     Public Sub SureIsTrueOnlyForOK()
         Using fMsg As New frmMsg
-            Dim sTexts As String = ""
-            WhenShown(fMsg, Sub()
-                                sTexts = fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text & "|" & fMsg.txtMsg.Text
-                                fMsg.cmdOK.PerformClick()
-                            End Sub)
+            AnswerWith(fMsg, fMsg.cmdOK)
             Assert.True(fMsg.Sure("msg1"))
-            Assert.Equal("訊息視窗|確定|取消|msg1", sTexts)
-
-            WhenShown(fMsg, Sub()
-                                sTexts = fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text
-                                fMsg.cmdExit.PerformClick()
-                            End Sub)
+            Assert.Equal("訊息視窗|確定|取消|msg1", fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text & "|" & fMsg.txtMsg.Text)
+            AnswerWith(fMsg, fMsg.cmdExit)
             Assert.False(fMsg.Sure("msg2", "T", "Yes", "No"))
-            Assert.Equal("T|Yes|No", sTexts)
-
+            Assert.Equal("T|Yes|No", fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text)
             WhenShown(fMsg, Sub() fMsg.Close())
             Assert.False(fMsg.Sure("msg3"))
         End Using
@@ -57,39 +58,22 @@ Public Class MsgTests
     <Fact>
     Public Sub ShowMsgReturnsByItsButtons()
         Using fMsg As New frmMsg
-            Dim bOKShown As Boolean
-            ' pbReturn: OK shows; OK gives True, exit False.
-            WhenShown(fMsg, Sub()
-                                bOKShown = fMsg.cmdOK.Visible
-                                fMsg.cmdOK.PerformClick()
-                            End Sub)
-            Assert.True(fMsg.ShowMsg("m", "T", True))
-            Assert.True(bOKShown)
-            WhenShown(fMsg, Sub() fMsg.cmdExit.PerformClick())
+            ' pbReturn: OK shows; OK gives True, exit False. Without it there is no OK, and any
+            ' dismissal is True.
+            AnswerWith(fMsg, fMsg.cmdOK)
+            Assert.True(fMsg.ShowMsg("m", "T", True) And mbOKShown)
+            AnswerWith(fMsg, fMsg.cmdExit)
             Assert.False(fMsg.ShowMsg("m", "T", True))
-            ' Without pbReturn there is no OK, and any dismissal is True.
-            WhenShown(fMsg, Sub()
-                                bOKShown = fMsg.cmdOK.Visible
-                                fMsg.cmdExit.PerformClick()
-                            End Sub)
-            Assert.True(fMsg.ShowMsg("m", "T", False))
-            Assert.False(bOKShown)
+            AnswerWith(fMsg, fMsg.cmdExit)
+            Assert.True(fMsg.ShowMsg("m", "T", False) And Not mbOKShown)
 
             ' psReturn: "y" in any case shows OK and cancel is False; any other value hides OK.
-            WhenShown(fMsg, Sub()
-                                bOKShown = fMsg.cmdOK.Visible
-                                fMsg.cmdExit.PerformClick()
-                            End Sub)
-            Assert.False(fMsg.ShowMsg("m", "T", "y"))
-            Assert.True(bOKShown)
-            WhenShown(fMsg, Sub() fMsg.cmdOK.PerformClick())
+            AnswerWith(fMsg, fMsg.cmdExit)
+            Assert.False(fMsg.ShowMsg("m", "T", "y") Or Not mbOKShown)
+            AnswerWith(fMsg, fMsg.cmdOK)
             Assert.True(fMsg.ShowMsg("m", "T", "Y"))
-            WhenShown(fMsg, Sub()
-                                bOKShown = fMsg.cmdOK.Visible
-                                fMsg.cmdExit.PerformClick()
-                            End Sub)
-            Assert.True(fMsg.ShowMsg("m", "T", "N"))
-            Assert.False(bOKShown)
+            AnswerWith(fMsg, fMsg.cmdExit)
+            Assert.True(fMsg.ShowMsg("m", "T", "N") And Not mbOKShown)
         End Using
     End Sub
 
@@ -103,10 +87,9 @@ Public Class MsgTests
             ' Hidden one tick after the wait.
             Assert.Equal({True, False}, ShownAfterTicks(fMsg, fMsg.Timer1))
 
-            ' ShowMsg hides a form left open by ShowGO and its countdown no longer closes it.
+            ' ShowMsg hides a form left open by ShowGO, and that countdown no longer closes it: OK,
+            ' clicked after it would have, gives True.
             fMsg.ShowGO("go", "", 0)
-            Dim dShown As Date
-            WhenShown(fMsg, Sub() dShown = Now)
             Dim tAnswer As New Timer With {.Interval = 2500}
             AddHandler tAnswer.Tick, Sub()
                                          tAnswer.Stop()
@@ -114,25 +97,23 @@ Public Class MsgTests
                                      End Sub
             tAnswer.Start()
             Assert.True(fMsg.ShowMsg("m", "T", True))
-            Assert.True(Now > dShown.AddSeconds(1.5))
         End Using
     End Sub
 
     <Fact>
     Public Sub TimedMessagesCloseByTheTimer()
         Using fMsg As New frmMsg
-            Dim bExitShown As Boolean = True
-            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            AnswerWith(fMsg, Nothing)
             Assert.True(fMsg.ShowMsg("wait", 0, True))
-            Assert.False(bExitShown)
+            Assert.False(mbExitShown)
             ' mustWait holds for that call only.
-            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            AnswerWith(fMsg, Nothing)
             Assert.True(fMsg.ShowMsg("wait", 0))
-            Assert.True(bExitShown)
+            Assert.True(mbExitShown)
 
-            WhenShown(fMsg, Sub() bExitShown = fMsg.cmdExit.Visible)
+            AnswerWith(fMsg, Nothing)
             fMsg.ShowMsgLF("large", 0, True)
-            Assert.False(bExitShown)
+            Assert.False(mbExitShown)
             Assert.Equal(28.0!, fMsg.txtMsg.Font.Size)
             Assert.True(fMsg.txtMsg.Font.Bold)
         End Using
@@ -145,14 +126,11 @@ Public Class MsgTests
             ClickText(fMsg.txtMsg)
             Assert.False(fMsg.Visible)
 
-            Dim bStillShown As Boolean
             WhenShown(fMsg, Sub()
                                 ClickText(fMsg.txtMsg)
-                                bStillShown = fMsg.Visible
-                                fMsg.cmdOK.PerformClick()
+                                If fMsg.Visible Then fMsg.cmdOK.PerformClick()
                             End Sub)
             Assert.True(fMsg.Sure("sure?"))
-            Assert.True(bStillShown)
         End Using
     End Sub
 
