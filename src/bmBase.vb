@@ -123,9 +123,8 @@ Public Module bmBase
     ''' waiting.
     ''' </summary>
     Public Sub StartDoc(ByVal psCmdLine As String, ByVal piWinStyle As Integer)
-        Dim pInfo As New ProcessStartInfo(psCmdLine)
-        Dim iSpace As Integer = InStr(psCmdLine, " ")
-        If iSpace > 0 Then pInfo = New ProcessStartInfo(Left(psCmdLine, iSpace - 1), Mid(psCmdLine, iSpace + 1))
+        Dim iSpace As Integer = InStr(psCmdLine & " ", " ")
+        Dim pInfo As New ProcessStartInfo(Left(psCmdLine, iSpace - 1), Mid(psCmdLine, iSpace + 1))
         pInfo.UseShellExecute = True
         Select Case piWinStyle
             Case AppWinStyle.Hide : pInfo.WindowStyle = ProcessWindowStyle.Hidden
