@@ -44,6 +44,16 @@ Public Class StartTests
         Return File.ReadAllText(sLog)
     End Function
 
+    ' The AP03 stand-in's record, once it holds piStarts starts.
+    Private Function AP03Record(ByVal piStarts As Integer) As String
+        Dim sRecord As String = Path.Combine(msWork, "AP03.log")
+        Dim dEnd As Date = Now.AddSeconds(30)
+        Do Until (File.Exists(sRecord) AndAlso File.ReadAllLines(sRecord).Length >= piStarts) Or Now > dEnd
+            Threading.Thread.Sleep(200)
+        Loop
+        Return File.ReadAllText(sRecord)
+    End Function
+
     <Fact>
     Public Sub StartCopiesUpdatesAndStartsTheMainProgram()
         File.WriteAllText(Path.Combine(msWork, "APClient.ini"), "[PARAM]" & vbCrLf & "DBSource=" & msServer & vbCrLf & "StartEXE=AP03" & vbCrLf & "UserID=u1" & vbCrLf & "UserPWD=p1" & vbCrLf)
@@ -75,12 +85,7 @@ Public Class StartTests
         Assert.Equal(#1/1/2020#, File.GetLastWriteTime(sOld))
         Dim dRenamed As Date = Date.ParseExact(Path.GetExtension(sOld).Substring(1), "yyyyMMddHHmmss", Nothing)
         Assert.InRange(dRenamed, dStart, Now)
-        Dim sRecord As String = Path.Combine(msWork, "AP03.log")
-        Dim dEnd As Date = Now.AddSeconds(30)
-        Do Until File.Exists(sRecord) Or Now > dEnd
-            Threading.Thread.Sleep(200)
-        Loop
-        Assert.Equal("APS", Trim(File.ReadAllText(sRecord)).Trim(ChrW(13), ChrW(10)))
+        Assert.Equal("APS" & vbCrLf, AP03Record(1))
 
         ' A second start finds every file up to date and copies nothing.
         File.Delete(Path.Combine(msWork, "APClient.log"))
@@ -90,6 +95,7 @@ Public Class StartTests
         Assert.Contains("POSINFO: ", sLog)
         Assert.Contains("APClient FileDate: ", sLog)
         Assert.Single(Directory.GetFiles(msWork, "APClient.EXE.2*"))
+        Assert.Equal("APS" & vbCrLf & "APS" & vbCrLf, AP03Record(2))
     End Sub
 
     ''' <summary>
