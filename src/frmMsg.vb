@@ -57,6 +57,9 @@ L1:
         Else
             cmdExit.Text = psCancelButtonText
         End If
+        ' As in ShowMsg, a form left shown by ShowGO is hidden and its countdown stopped.
+        If Me.Visible Then Me.Hide()
+        Timer1.Enabled = False
         If Me.ShowDialog() = Windows.Forms.DialogResult.OK Then Return True
         Return False
     End Function
@@ -113,6 +116,7 @@ L2:
         ' With the exit button hidden, the timer ends the wait. Clicking the text still hides the
         ' form, because cmdOK is hidden.
         If pbMustWait Then cmdExit.Visible = False
+        If Me.Visible Then Me.Hide()
         Me.ShowDialog()
 ' Runs after both a normal return and an error. It restores the exit button and stops the timer
 ' for the next caller.
@@ -142,6 +146,7 @@ L1:
         Timer1.Interval = 1000
         Timer1.Enabled = True
         If pbMustWait Then cmdExit.Visible = False
+        If Me.Visible Then Me.Hide()
         Me.ShowDialog()
         bRet = True
 L0:     On Error Resume Next
@@ -172,6 +177,8 @@ L1:
         Else
             cmdOK.Visible = False
         End If
+        If Me.Visible Then Me.Hide()
+        Timer1.Enabled = False
         If Me.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Return True
         Else
@@ -189,8 +196,10 @@ L1:
     End Sub
 
     Private Sub frmMsg_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
-        ' Mono's ShowDialog disables every open form, this one too once ShowGO has shown it.
+        ' Mono's ShowDialog disables every open form, this one too once ShowGO has shown it, and
+        ' keeps the last answer as the DialogResult.
         If Me.Modal Then Me.Enabled = True
+        If Me.Modal And Me.Visible Then Me.DialogResult = Windows.Forms.DialogResult.None
     End Sub
 
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click

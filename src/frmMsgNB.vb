@@ -53,6 +53,8 @@ L1:
             Me.Text = psTitle
         End If
         cmdOK.Visible = False
+        ' ShowHide clears TopLevel.
+        TopLevel = True
         miTick = 0
         miWaitTime = piWaitTime
         Timer1.Interval = 1000

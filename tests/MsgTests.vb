@@ -39,7 +39,16 @@ Public Class MsgTests
                              If pButton IsNot Nothing Then pButton.PerformClick()
                          End Sub)
     End Sub
-    Dim mbOKShown, mbExitShown As Boolean
+    Dim mbOKShown, mbExitShown, mbErrorBox As Boolean
+
+    ' Closes any form but pForm, as ErrorProc's message box; returns whether there was one.
+    Private Function CloseErrorBox(ByVal pForm As Form) As Boolean
+        Dim bFound As Boolean = False
+        For i As Integer = Application.OpenForms.Count - 1 To 0 Step -1
+            If Application.OpenForms(i) IsNot pForm Then Application.OpenForms(i).Close() : bFound = True
+        Next
+        Return bFound
+    End Function
 
     <Fact>
     Public Sub SureIsTrueOnlyForOK()
@@ -47,11 +56,12 @@ Public Class MsgTests
             AnswerWith(fMsg, fMsg.cmdOK)
             Assert.True(fMsg.Sure("msg1"))
             Assert.Equal("訊息視窗|確定|取消|msg1", fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text & "|" & fMsg.txtMsg.Text)
+            ' Closing the window is False, also after an OK.
+            WhenShown(fMsg, Sub() fMsg.Close())
+            Assert.False(fMsg.Sure("msg3"))
             AnswerWith(fMsg, fMsg.cmdExit)
             Assert.False(fMsg.Sure("msg2", "T", "Yes", "No"))
             Assert.Equal("T|Yes|No", fMsg.Text & "|" & fMsg.cmdOK.Text & "|" & fMsg.cmdExit.Text)
-            WhenShown(fMsg, Sub() fMsg.Close())
-            Assert.False(fMsg.Sure("msg3"))
         End Using
     End Sub
 
@@ -78,7 +88,7 @@ Public Class MsgTests
     End Sub
 
     <Fact>
-    Public Sub ShowGOHidesByItsTimerAndShowMsgStopsIt()
+    Public Sub ShowGOHidesByItsTimerAndTheDialogsStopIt()
         Using fMsg As New frmMsg
             fMsg.ShowGO("go", "", 1)
             Assert.True(fMsg.Visible)
@@ -87,16 +97,18 @@ Public Class MsgTests
             ' Hidden one tick after the wait.
             Assert.Equal({True, False}, ShownAfterTicks(fMsg, fMsg.Timer1))
 
-            ' ShowMsg hides a form left open by ShowGO, and that countdown no longer closes it: OK,
-            ' clicked after it would have, gives True.
-            fMsg.ShowGO("go", "", 0)
-            Dim tAnswer As New Timer With {.Interval = 2500}
-            AddHandler tAnswer.Tick, Sub()
-                                         tAnswer.Stop()
-                                         fMsg.cmdOK.PerformClick()
-                                     End Sub
-            tAnswer.Start()
-            Assert.True(fMsg.ShowMsg("m", "T", True))
+            ' Each dialog with OK hides a form left open by ShowGO, and that countdown no longer
+            ' closes it: OK, clicked after it would have, gives True.
+            For Each fDialog As Func(Of Boolean) In {Function() fMsg.Sure("s"), Function() fMsg.ShowMsg("m", "T", "Y"), Function() fMsg.ShowMsg("m", "T", True)}
+                fMsg.ShowGO("go", "", 0)
+                Dim tAnswer As New Timer With {.Interval = 2500}
+                AddHandler tAnswer.Tick, Sub()
+                                             tAnswer.Stop()
+                                             fMsg.cmdOK.PerformClick()
+                                         End Sub
+                tAnswer.Start()
+                Assert.True(fDialog())
+            Next
         End Using
     End Sub
 
@@ -111,6 +123,15 @@ Public Class MsgTests
             Assert.True(fMsg.ShowMsg("wait", 0))
             Assert.True(mbExitShown)
 
+            ' A form left open by ShowGO is hidden first and shown modally, not refused into an
+            ' error box, which is closed here.
+            fMsg.ShowGO("go", "", 5)
+            WhenShown(fMsg, Sub() mbErrorBox = CloseErrorBox(fMsg))
+            Assert.True(fMsg.ShowMsg("wait", 0))
+            fMsg.ShowGO("go", "", 5)
+            WhenShown(fMsg, Sub() mbErrorBox = CloseErrorBox(fMsg))
+            fMsg.ShowMsgLF("large", 0, True)
+            Assert.False(mbErrorBox)
             AnswerWith(fMsg, Nothing)
             fMsg.ShowMsgLF("large", 0, True)
             Assert.False(mbExitShown)
@@ -167,7 +188,7 @@ Public Class MsgTests
 
             ' ShowGO after a splash shows the exit button again; exit hides it and stops the countdown.
             fNB.ShowGO("go", "T", 1)
-            Assert.True(fNB.Visible)
+            Assert.True(fNB.Visible And fNB.TopLevel)
             Assert.True(fNB.cmdExit.Visible)
             Assert.Equal("T", fNB.Text)
             fNB.cmdExit.PerformClick()

@@ -153,6 +153,7 @@ ErrorHandler:
         If Not My.Computer.Network.Ping(psServer) Then
             Msg = _T("主機", "") & ":" & psServer & _T("不存在或未開機", "")
             frmMsg.ShowMsg(Msg, App.Title, False)
+            Exit Function
         End If
         CheckNetwork = True
 
