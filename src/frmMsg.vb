@@ -12,8 +12,6 @@ Public Class frmMsg
         ' Shows the message without blocking and returns at once. The timer hides it after
         ' piWaitTime + 1 ticks, so the default of 7 gives about 8 seconds.
         On Error GoTo L1
-        Dim sSql As String = ""
-        Dim sStr As String = ""
 
         txtMsg.Text = psMsg
         If psTitle = "" Then
@@ -66,8 +64,6 @@ L1:
 
     Function ShowMsg(ByVal psMsg As String, Optional ByVal psTitle As String = "", Optional ByVal pbReturn As Boolean = False) As Boolean
         On Error GoTo L2
-        Dim sSql As String = ""
-        Dim sStr As String = ""
         Dim bRet As Boolean = False
 
         ' ShowDialog fails on a form that is already shown modelessly (for example by ShowGO), so
@@ -102,8 +98,6 @@ L2:
 
     Sub ShowMsgLF(ByVal psMsg As String, ByVal piTimeOut As Integer, Optional ByVal pbMustWait As Boolean = False)
         On Error GoTo L1
-        Dim sSql As String = ""
-        Dim sStr As String = ""
         ' The larger font stays on this instance after the call returns.
         txtMsg.Font = New Font("新細明體", 28, FontStyle.Bold)
         txtMsg.Text = psMsg
@@ -136,8 +130,6 @@ L1:
     ''' </summary>
     Function ShowMsg(ByVal psMsg As String, ByVal piTimeOut As Integer, Optional ByVal pbMustWait As Boolean = False) As Boolean
         On Error GoTo L1
-        Dim sSql As String = ""
-        Dim sStr As String = ""
         Dim bRet As Boolean = False
         txtMsg.Text = psMsg
         cmdOK.Visible = False

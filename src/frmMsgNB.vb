@@ -80,7 +80,6 @@ L1:
 
     Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         On Error GoTo L1
-        Dim sTmp As String = Timer1.Interval
         miTick = miTick + 1
         ' Uses >=, unlike frmMsg, so a wait of 7 hides after the seventh tick, about 7 seconds.
         If miTick >= miWaitTime Then ShowHide()

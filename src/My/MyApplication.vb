@@ -5,10 +5,9 @@ Partial Friend Class MyApplication
     Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
         On Error GoTo ErrorHandler
         Dim strToday As String = "R.230128"
-        Dim tmpAP7, tmpAPClient, tmpNewClient, newDate, CntStr, tmpServer, tmpUserPWD, tmpUserID, Msg, sFName, tmpDBSource, tmpStartEXE As String
+        Dim tmpAP7, tmpAPClient, tmpNewClient, newDate, CntStr, tmpServer, tmpUserPWD, tmpUserID, sFName, tmpDBSource, tmpStartEXE As String
         Dim tmpFileAP7, tmpFileWork, tmpFileDateAP7, tmpFileDateWork As String
 
-        Msg = ""
         newDate = ""
         sFName = "APClient.ini"
         InitGlobal(sFName, ".")
@@ -145,9 +144,8 @@ ErrorHandler:
     End Sub
     Private Function CheckNetwork(ByVal psServer As String) As Boolean
         On Error GoTo ErrorHandler
-        Dim Msg, tmp As String
+        Dim Msg As String
         Msg = ""
-        tmp = ""
         CheckNetwork = False
 
         If Not My.Computer.Network.Ping(psServer) Then
