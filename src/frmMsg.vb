@@ -182,7 +182,7 @@ L1:
         End If
     End Function
 
-    Private Sub fmMsg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMsg_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
         Me.TopMost = True
     End Sub
