@@ -5,10 +5,9 @@ Partial Friend Class MyApplication
     Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
         On Error GoTo ErrorHandler
         Dim strToday As String = "R.230128"
-        Dim tmpAP7, tmpAPClient, tmpNewClient, newDate, CntStr, tmpServer, tmpUserPWD, tmpUserID, sFName, tmpDBSource, tmpStartEXE As String
+        Dim tmpAP7, tmpAPClient, tmpNewClient, CntStr, tmpStartCmd, tmpUserPWD, tmpUserID, sFName, tmpDBSource, tmpStartEXE As String
         Dim tmpFileAP7, tmpFileWork, tmpFileDateAP7, tmpFileDateWork As String
 
-        newDate = ""
         sFName = "APClient.ini"
         InitGlobal(sFName, ".")
         '===== Server =====
@@ -101,8 +100,7 @@ Partial Friend Class MyApplication
                 tmpNewClient = tmpAPClient & "." & Format(Date.Now, "yyyyMMddHHmmss")
                 If FileExists(tmpNewClient) Then Kill(tmpNewClient)
                 Rename(tmpAPClient, tmpNewClient)
-                newDate = "Rename OK"
-                WriteLog(newDate)
+                WriteLog("Rename OK")
                 System.IO.File.Copy(tmpAP7, tmpAPClient)
                 WriteLog("APClient Updated: " & tmpFileDateAP7)
             Else
@@ -131,9 +129,9 @@ Partial Friend Class MyApplication
             WriteLog("POSINFO Not Found:" & tmpFileAP7)
         End If
         '=====
-        tmpServer = gAP7Path & "\" & tmpStartEXE & " APS" 'AP03.exe, AP05.exe
-        StartDoc(tmpServer, 1)
-        WriteLog("Start =>" & tmpServer)
+        tmpStartCmd = gAP7Path & "\" & tmpStartEXE & " APS" 'AP03.exe, AP05.exe
+        StartDoc(tmpStartCmd, AppWinStyle.NormalFocus)
+        WriteLog("Start =>" & tmpStartCmd)
         DoEvents()
 Finish:
         On Error Resume Next
