@@ -53,15 +53,17 @@ Public Module bmBase
     ''' </summary>
     Public Function getIni(ByVal psFile As String, ByVal psSection As String, ByVal psKey As String) As String
         Dim sLine As String
+        Dim iEqual As Integer
         Dim bSection As Boolean = False
         getIni = ""
         If Not FileExists(psFile) Then Exit Function
         For Each sLine In System.IO.File.ReadAllLines(psFile)
             sLine = Trim(sLine)
+            iEqual = InStr(sLine, "=")
             If Left(sLine, 1) = "[" Then
                 bSection = (sLine = "[" & psSection & "]")
-            ElseIf bSection And InStr(sLine, "=") > 0 Then
-                If Trim(Left(sLine, InStr(sLine, "=") - 1)) = psKey Then Return Trim(Mid(sLine, InStr(sLine, "=") + 1))
+            ElseIf bSection And iEqual > 0 Then
+                If Trim(Left(sLine, iEqual - 1)) = psKey Then Return Trim(Mid(sLine, iEqual + 1))
             End If
         Next
     End Function
